@@ -106,6 +106,10 @@ Module Helpers
         Return Form.lstDestFiles.Items.Cast(Of String).ToArray()
     End Function
 
+    Public Function FileNames(ByVal Folder As String) As String()
+        Return Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray()
+    End Function
+
     ''' <summary>A new folder under the test run's home, holding empty-ish files of the given names.</summary>
     Public Function NewFolder(ByVal ParamArray Files() As String) As String
         Dim Folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), Path.GetRandomFileName())

@@ -148,11 +148,11 @@ Public Class MainFormTests
             Dim Titles As List(Of String) = AnswerMsgBox(DialogResult.No)
             Form.btnRename.PerformClick()
             Assert.Equal({"Rename files"}, Titles)
-            Assert.Equal({"a.mp3", "b.mp3"}, Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Assert.Equal({"a.mp3", "b.mp3"}, FileNames(Folder))
 
             AnswerMsgBox(DialogResult.Yes)
             Form.btnRename.PerformClick()
-            Assert.Equal({"001 a.mp3", "002 b.mp3"}, Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Assert.Equal({"001 a.mp3", "002 b.mp3"}, FileNames(Folder))
             Assert.Equal("All files successfully renamed or copied.", Form.lblMessage.Text)
         End Using
     End Sub
@@ -169,8 +169,8 @@ Public Class MainFormTests
             Dim Titles As List(Of String) = AnswerMsgBox(DialogResult.Yes)
             Form.btnRename.PerformClick()
             Assert.Equal({"Rename files"}, Titles)
-            Assert.Equal({"001 a.mp3", "002 b.mp3"}, Directory.GetFiles(Target).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-            Assert.Equal({"a.mp3", "b.mp3"}, Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Assert.Equal({"001 a.mp3", "002 b.mp3"}, FileNames(Target))
+            Assert.Equal({"a.mp3", "b.mp3"}, FileNames(Folder))
         End Using
     End Sub
 
