@@ -9,7 +9,8 @@ Imports Microsoft.Win32
 ''' answers its message boxes and dialogs, and makes media files for it to list.
 ''' </summary>
 Module Helpers
-    Public Const SettingsKey As String = "HKEY_CURRENT_USER\Software\SyraRa.dk\MediaFileRenamer"
+    Private Const SettingsSubKey As String = "Software\SyraRa.dk\MediaFileRenamer"
+    Private Const SettingsKey As String = "HKEY_CURRENT_USER\" & SettingsSubKey
     ''' <summary>Titles of the boxes that no test answered; the watchdog closed them.</summary>
     Public UnexpectedBoxes As New List(Of String)
     Private Watchdog As Windows.Forms.Timer
@@ -26,7 +27,7 @@ Module Helpers
 
     ''' <summary>Starts frmMain with only the given name/value pairs in the registry.</summary>
     Public Function StartForm(ByVal ParamArray Settings() As String) As frmMain
-        Registry.CurrentUser.DeleteSubKeyTree("Software\SyraRa.dk\MediaFileRenamer", False)
+        Registry.CurrentUser.DeleteSubKeyTree(SettingsSubKey, False)
         For i As Integer = 0 To Settings.Length - 1 Step 2
             Registry.SetValue(SettingsKey, Settings(i), Settings(i + 1))
         Next
@@ -149,12 +150,10 @@ Module Helpers
         Dim Extended As New MemoryStream, x As New BinaryWriter(Extended)
         x.Write(CShort(Attributes.Length \ 2))
         For i As Integer = 0 To Attributes.Length - 1 Step 2
-            x.Write(CShort(Attributes(i).Length * 2 + 2))
-            x.Write(Text.Encoding.Unicode.GetBytes(Attributes(i) & Chr(0)))
+            WriteAsfString(x, Attributes(i))
             If TypeOf Attributes(i + 1) Is String Then
                 x.Write(0S)
-                x.Write(CShort(Attributes(i + 1).Length * 2 + 2))
-                x.Write(Text.Encoding.Unicode.GetBytes(Attributes(i + 1) & Chr(0)))
+                WriteAsfString(x, Attributes(i + 1))
             Else
                 x.Write(3S)
                 x.Write(4S)
@@ -172,6 +171,12 @@ Module Helpers
             f.Write(Objects.ToArray())
             WriteAsfObject(f, "75B22636-668E-11CF-A6D9-00AA0062CE6C", New Byte(99) {})
         End Using
+    End Sub
+
+    ''' <summary>A length in bytes, then the text in UTF-16 with its null.</summary>
+    Private Sub WriteAsfString(ByVal w As BinaryWriter, ByVal Value As String)
+        w.Write(CShort(Value.Length * 2 + 2))
+        w.Write(Text.Encoding.Unicode.GetBytes(Value & Chr(0)))
     End Sub
 
     Private Sub WriteAsfObject(ByVal w As BinaryWriter, ByVal Id As String, ByVal Body() As Byte)
