@@ -187,6 +187,9 @@ Partial Public Class clsMusicTag
         Dim hbnumentries As Integer
         Dim genre As String, year As String, tmp As String
         Try
+            ' A reused instance forgets the previous file's attributes.
+            attrs.Clear()
+            attrValues.Clear()
             ' The ASF header object's GUID is followed by a 64-bit size, a 32-bit count of header
             ' objects and 2 reserved bytes.
             hblen = br.ReadInt64()
@@ -378,6 +381,10 @@ Partial Public Class clsMusicTag
 
                 Case Else
                     TagType = "Error: Unknown datatype in Extended Content Block (WMA)"
+                    ' The value (a GUID, say) is skipped by its length, so the next descriptor is
+                    ' read from its start.
+                    Length = br.ReadUInt16()
+                    br.BaseStream.Position += Length
             End Select
 
         Next

@@ -135,8 +135,8 @@ Module Helpers
 
     ''' <summary>
     ''' A WMA file: an ASF header holding a content description object and an extended content
-    ''' description object (name/value pairs; a String value is stored as text, an Integer as a
-    ''' DWORD), then a data object.
+    ''' description object (name/value pairs; a String value is stored as text, a Guid as a GUID,
+    ''' an Integer as a DWORD), then a data object.
     ''' </summary>
     Public Sub WriteWma(ByVal FileName As String, ByVal Title As String, ByVal Author As String, ByVal Description As String, ByVal ParamArray Attributes() As Object)
         Dim Content As New MemoryStream, c As New BinaryWriter(Content)
@@ -154,6 +154,10 @@ Module Helpers
             If TypeOf Attributes(i + 1) Is String Then
                 x.Write(0S)
                 WriteAsfString(x, Attributes(i + 1))
+            ElseIf TypeOf Attributes(i + 1) Is Guid Then
+                x.Write(6S)
+                x.Write(16S)
+                x.Write(CType(Attributes(i + 1), Guid).ToByteArray())
             Else
                 x.Write(3S)
                 x.Write(4S)

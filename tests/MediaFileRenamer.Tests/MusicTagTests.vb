@@ -21,9 +21,10 @@ Public Class MusicTagTests
         Assert.Equal({"Title", "Author", "Description", "Album", "2004", "WMA"}, {Tag.TagTitle, Tag.TagArtist, Tag.TagComment, Tag.TagAlbum, Tag.TagYear, Tag.TagType})
         Assert.Equal(4, Tag.TagTrack)
 
-        WriteWma(Path.Combine(Folder, "b.wma"), "", "", "", "WM/Track", "5")
-        Tag = New clsMusicTag
+        ' The same instance reads a second file, past a value of a type it does not keep.
+        WriteWma(Path.Combine(Folder, "b.wma"), "", "", "", "WM/AlbumTitle", "Album B", "WM/MediaClassPrimaryID", Guid.NewGuid(), "WM/Track", "5")
         Assert.Equal(clsMusicTag.TagTypes.WMA, Tag.ReadTag(Path.Combine(Folder, "b.wma")))
+        Assert.Equal("Album B", Tag.TagAlbum)
         Assert.Equal(5, Tag.TagTrack)
     End Sub
 
