@@ -269,7 +269,7 @@ Partial Class dlgSettings
 		'
 		'sfdPlaylist
 		'
-		Me.sfdPlaylist.DefaultExt = "*.txt"
+		Me.sfdPlaylist.DefaultExt = "txt"
 		Me.sfdPlaylist.Title = "Select folder and filename for playlist file:"
 		Me.sfdPlaylist.ValidateNames = False
 		'

@@ -77,14 +77,15 @@ Module Helpers
         WaitForDestList(Form)
     End Sub
 
-    ''' <summary>Runs Action once on the next box or dialog that opens beside frmMain.</summary>
+    ''' <summary>Runs Action once on the next box or dialog that opens, beside frmMain and any that are open now.</summary>
     Public Sub WhenFormOpens(ByVal Action As Action(Of Form))
+        Dim Before As Integer = OtherForms().Count
         Dim Timer As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler Timer.Tick, Sub()
                                    Dim Opened As List(Of Form) = OtherForms()
-                                   If Opened.Count = 0 Then Return
+                                   If Opened.Count <= Before Then Return
                                    Timer.Stop()
-                                   Action(Opened(0))
+                                   Action(Opened.Last())
                                End Sub
         Timer.Start()
     End Sub

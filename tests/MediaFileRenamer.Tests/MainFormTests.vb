@@ -177,7 +177,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub SetupDialogAppliesItsSettingsOnOkOnly()
         Dim Folder As String = NewFolder("a.mp3", "b.mp3")
-        Dim Playlist As String = Path.Combine(NewFolder(), "made.m3u")
+        Dim Playlist As String = Path.Combine(NewFolder(), "made.txt")
         Dim Example As String = "", Digits2Shown As Boolean
         Using Form As frmMain = StartForm("Source Folder", Folder, "Sortorder", "Alpha")
             WhenFormOpens(Sub(Dialog)
@@ -186,7 +186,13 @@ Public Class MainFormTests
                               Settings.radioDelimUnder.Checked = True
                               Settings.chkNumeric.Checked = True
                               Settings.txtPrefix.Text = "x"
-                              Settings.txtPlaylist.Text = Playlist
+                              ' Browse: the user picks "All files" and types the name without its extension.
+                              Settings.sfdPlaylist.FilterIndex = 2
+                              WhenFormOpens(Sub(Save)
+                                                Save.ActiveControl.Text = Path.ChangeExtension(Playlist, Nothing)
+                                                Save.AcceptButton.PerformClick()
+                                            End Sub)
+                              Settings.btnBrowse.PerformClick()
                               Settings.chkFullPath.Checked = True
                               Example = Settings.lblExample.Text
                               Settings.btnOk.PerformClick()
