@@ -671,7 +671,9 @@ Public Class frmMain
             For i = 0 To lstDestFiles.Items.Count - 1
                 'Rename/copy file
                 If chkDestSame.Checked Then
-                    Rename(txtSourceFolder.Text & arrFilenames(CInt(i)), txtSourceFolder.Text & lstDestFiles.Items(CInt(i)))
+                    ' A name that stays as it is (no index-number to remove) is left alone, as
+                    ' Rename refuses a new name that exists.
+                    If arrFilenames(CInt(i)) <> lstDestFiles.Items(CInt(i)) Then Rename(txtSourceFolder.Text & arrFilenames(CInt(i)), txtSourceFolder.Text & lstDestFiles.Items(CInt(i)))
                 Else
                     FileCopy(txtSourceFolder.Text & arrFilenames(CInt(i)), txtDestFolder.Text & lstDestFiles.Items(CInt(i)))
                 End If
@@ -679,8 +681,8 @@ Public Class frmMain
                 lblDestNumFiles.Text = "Files done: " & (i + 1)
                 Application.DoEvents()
             Next
-            ' The source list is reloaded only in this case.
-            If bHasNumber And Not chkRemoveTrack.Checked Then
+            ' The source list is reloaded after renaming in place, so it shows the new names.
+            If bHasNumber And Not chkRemoveTrack.Checked Or chkDestSame.Checked Then
                 PopulateSourceList(True)
             End If
             Me.Cursor = Windows.Forms.Cursors.Default
@@ -747,16 +749,17 @@ Public Class frmMain
         If tmpString.Substring(0, 1) = "#" Then tmpString = tmpString.Remove(0, 1)
         ' Four leading digits are removed without looking for a separator. Three or two digits
         ' also remove one following space, "-" or "_". For example, "0123Song.mp3" becomes
-        ' "Song.mp3", and "012_Song.mp3" becomes "Song.mp3".
-        If IsNumeric(tmpString.Substring(0, 4)) Then
+        ' "Song.mp3", and "012_Song.mp3" becomes "Song.mp3". Digits that run up to the extension's
+        ' dot are the whole name and stay, so "12.mp3" is kept.
+        If tmpString Like "####[!.]*" Then
             tmpString = tmpString.Remove(0, 4)
             Return (tmpString)
-        ElseIf IsNumeric(tmpString.Substring(0, 3)) Then
+        ElseIf tmpString Like "###[!0-9.]*" Then
             tmpString = tmpString.Remove(0, 3)
             If tmpString.Substring(0, 1) = " " Or tmpString.Substring(0, 1) = "-" Or tmpString.Substring(0, 1) = "_" Then _
                 tmpString = tmpString.Remove(0, 1)
             Return (tmpString)
-        ElseIf IsNumeric(tmpString.Substring(0, 2)) Then
+        ElseIf tmpString Like "##[!0-9.]*" Then
             tmpString = tmpString.Remove(0, 2)
             If tmpString.Substring(0, 1) = " " Or tmpString.Substring(0, 1) = "-" Or tmpString.Substring(0, 1) = "_" Then _
                 tmpString = tmpString.Remove(0, 1)

@@ -106,7 +106,7 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub ExistingIndexNumbersAreWarnedOfAndCanBeRemoved()
-        Dim Folder As String = NewFolder("01 Intro.mp3", "02-Song.mp3", "x.mp3")
+        Dim Folder As String = NewFolder("01 Intro.mp3", "02-Song.mp3", "12.mp3", "x.mp3")
         Using Form As frmMain = StartForm("Source Folder", Folder, "Sortorder", "Alpha")
             Assert.Contains("might already start with an index-number", Form.lblMessage.Text)
             Assert.True(Form.chkRemoveTrack.Visible)
@@ -116,8 +116,12 @@ Public Class MainFormTests
             Assert.True(File.Exists(Path.Combine(Folder, "01 Intro.mp3")))
 
             Form.chkRemoveTrack.Checked = True
-            Assert.Equal({"Intro.mp3", "Song.mp3", "x.mp3"}, DestNames(Form))
+            Assert.Equal({"Intro.mp3", "Song.mp3", "12.mp3", "x.mp3"}, DestNames(Form))
             Assert.False(Form.grpRename.Enabled)
+            AnswerMsgBox(DialogResult.Yes)
+            Form.btnRename.PerformClick()
+            Assert.Equal("All files successfully renamed or copied.", Form.lblMessage.Text)
+            Assert.Equal({"12.mp3", "Intro.mp3", "Song.mp3", "x.mp3"}, FileNames(Folder))
         End Using
     End Sub
 
@@ -154,6 +158,8 @@ Public Class MainFormTests
             Form.btnRename.PerformClick()
             Assert.Equal({"001 a.mp3", "002 b.mp3"}, FileNames(Folder))
             Assert.Equal("All files successfully renamed or copied.", Form.lblMessage.Text)
+            WaitForDestList(Form)
+            Assert.Equal({"001 a.mp3", "002 b.mp3"}, SourceNames(Form))
         End Using
     End Sub
 
