@@ -80,12 +80,12 @@ Public Class dlgSettings
 					If TypeOf pControl Is GroupBox Then
 						For Each pInner As Control In pControl.Controls
 							If pInner.Font.Size > 8.3 Then
-								pInner.Font = New Font(pInner.Font.Style, pInner.Font.Size / rFontFactor, pInner.Font.Style, GraphicsUnit.Point)
+								pInner.Font = New Font(pInner.Font.FontFamily, pInner.Font.Size / rFontFactor, pInner.Font.Style, GraphicsUnit.Point)
 							End If
 						Next
 					End If
 					If pControl.Font.Size > 8.3 Then
-						pControl.Font = New Font(pControl.Font.Style, pControl.Font.Size / rFontFactor, pControl.Font.Style, GraphicsUnit.Point)
+						pControl.Font = New Font(pControl.Font.FontFamily, pControl.Font.Size / rFontFactor, pControl.Font.Style, GraphicsUnit.Point)
 					End If
 				Next
 			End If
@@ -121,8 +121,8 @@ Public Class dlgSettings
 	Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
 		' Select playlist file
 		Try
-            ' With the box empty the dialog starts in My Documents.
-            sfdPlaylist.InitialDirectory = IIf(txtPlaylist.Text > "", txtPlaylist.Text, My.Computer.FileSystem.SpecialDirectories.MyDocuments)
+            ' The dialog starts in the playlist file's folder; with the box empty, in My Documents.
+            sfdPlaylist.InitialDirectory = IIf(txtPlaylist.Text > "", IO.Path.GetDirectoryName(txtPlaylist.Text), My.Computer.FileSystem.SpecialDirectories.MyDocuments)
             sfdPlaylist.Filter = "Playlist files (*.m3u;*.txt)|*.m3u;*.txt|All files (*.*)|*.*"
 			If sfdPlaylist.ShowDialog() = Windows.Forms.DialogResult.OK Then
 				txtPlaylist.Text = sfdPlaylist.FileName

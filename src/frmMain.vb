@@ -156,7 +156,7 @@ Public Class frmMain
                 txtPlaylist.Text = CStr(Registry.GetValue(RegistryPath, "Playlist Sort File", ""))
             End If
             If Registry.GetValue(RegistryPath, "Playlist Generate File", Nothing) Is Nothing Then
-                PlaylistFile = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                PlaylistFile = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Playlist.m3u")
             Else
                 PlaylistFile = CStr(Registry.GetValue(RegistryPath, "Playlist Generate File", ""))
             End If
@@ -332,9 +332,9 @@ Public Class frmMain
                     End If
                 Next
 
-                ' Sorting needs at least two entries. After the ReDim to 0 above the arrays always
-                ' hold at least one slot, even when no file was added.
-                If arrFilenames.GetUpperBound(0) > 0 Then
+                ' iCount counts the files added, as the arrays always hold a slot after the ReDim
+                ' to 0 above. A single file is still looked up in the playlist.
+                If iCount > 0 Then
                     'Sort file-array
                     Trace.WriteLine("MediaFileRenamer - Sorting files 0 thru " & (arrFilenames.GetUpperBound(0)).ToString)
                     ' This is a bubble sort: passes repeat until a whole pass makes no swap. In
@@ -400,10 +400,10 @@ Public Class frmMain
                         End If
 
                     Next
-                    lblDestNumFiles.Text = "Filecount: " & (lstDestFiles.Items.Count).ToString
                 End If
 
             End If
+            lblDestNumFiles.Text = "Filecount: " & (lstDestFiles.Items.Count).ToString
             btnRename.Enabled = lstDestFiles.Items.Count > 0
             MakePlaylistFileToolStripMenuItem.Enabled = lstDestFiles.Items.Count > 0
         Catch ex As Exception
@@ -448,9 +448,9 @@ Public Class frmMain
                         lstSourceFiles.Items.Add(FileName).Checked = True
                         FileName = Dir()
                     Loop
-                    lblFileInfo.Text = ""
-                    lblSourceNumFiles.Text = "Filecount: " & (lstSourceFiles.Items.Count).ToString
                 End If
+                lblFileInfo.Text = ""
+                lblSourceNumFiles.Text = "Filecount: " & (lstSourceFiles.Items.Count).ToString
                 ' The destination list is rebuilt by the timer instead of directly, so it runs
                 ' after this method has finished and the list has been drawn.
                 tmrDestUpdate.Enabled = True
@@ -587,7 +587,7 @@ Public Class frmMain
         Dim RecPos As Long
         Dim RecNo As Long = 0
 
-        If txtPlaylist.Text > "" And arrFilenames.GetUpperBound(0) > 0 Then
+        If txtPlaylist.Text > "" And arrFilenames(0) > "" Then
             Try
                 Trace.WriteLine("MediaFileRenamer - Reading playlist: " & txtSourceFolder.Text)
                 'Determine playlist format (*.pls or *.m3u/txt)
@@ -628,10 +628,11 @@ Public Class frmMain
                     End If
                 Loop
                 FileClose(FileNo)
-                ' Returning False, when there is no playlist, fewer than two files, or a read
-                ' error, tells the caller not to sort at all.
+                ' Returning False, when there is no playlist, no file, or a read error, tells the
+                ' caller not to sort at all.
                 Return True
             Catch ex As Exception
+                FileClose(FileNo)
                 MsgBox("Error reading or interpreting playlist-file:" & vbCrLf & txtPlaylist.Text & vbCrLf & vbCrLf & "Error: " & ex.Message & vbCrLf & "(method: InterpretPlaylist)", MsgBoxStyle.Exclamation, "Error in Media File Renamer")
             End Try
         End If
@@ -718,7 +719,7 @@ Public Class frmMain
         If IsNumeric(tmpString.Substring(0, 1)) Then
             'Filename starts with numeric chars
             i = 0
-            Do While IsNumeric(tmpString.Substring(i, 1)) And i < tmpString.Length
+            Do While IsNumeric(Mid(tmpString, i + 1, 1)) And i < tmpString.Length
                 i += 1
             Loop
             ' At least two leading digits followed by a space, "-" or "_" count as an index
@@ -727,8 +728,8 @@ Public Class frmMain
             If i >= 2 Then
                 'Filename starts with more than 2 numerals, check if following char is space,-,_ or if 1+ is _
                 'so probably index-number
-                If tmpString.Substring(i, 1) = " " Or tmpString.Substring(i, 1) = "-" Or _
-                   tmpString.Substring(i, 1) = "_" Or tmpString.Substring(i + 1, 1) = "_" _
+                If Mid(tmpString, i + 1, 1) = " " Or Mid(tmpString, i + 1, 1) = "-" Or _
+                   Mid(tmpString, i + 1, 1) = "_" Or Mid(tmpString, i + 2, 1) = "_" _
                 Then Return (True)
             Else
                 'filename starts with only 1 numeral, not index-number
@@ -825,6 +826,7 @@ Public Class frmMain
                 FileClose(iFile)
                 ShowMessage("Playlist-file created with all 'Destination Files'" & vbCrLf & "without an index-number.", True)
             Catch ex As Exception
+                FileClose(iFile)
                 MsgBox("Error creating playlist-file." & vbCrLf & "Error: " & ex.Message & vbCrLf & "(method: MakePlaylistFileToolStripMenuItem)", MsgBoxStyle.Exclamation, "Error in Media File Renamer")
             End Try
         End If
