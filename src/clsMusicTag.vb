@@ -39,12 +39,11 @@ Partial Public Class clsMusicTag
         Dim strArtist As String = New String(" ", 30)
         Dim strAlbum As String = New String(" ", 30)
         Dim strYear As String = New String(" ", 4)
-        Dim strNum As String = New String(" ", 28)
+        Dim strComment As String = New String(" ", 28)
         Dim lngSize As Long
-        Dim desaNum As Byte
-        Dim desaTrackNum As Byte
+        Dim bytZero As Byte
+        Dim bytTrack As Byte
         Dim TagRet As TagTypes
-        Dim ex As Exception
 
         Try
             ' Look for the ID3v1 tag !
@@ -107,21 +106,21 @@ Partial Public Class clsMusicTag
                     FileGet(intFile, strArtist)
                     FileGet(intFile, strAlbum)
                     FileGet(intFile, strYear)
-                    FileGet(intFile, strNum)
-                    FileGet(intFile, desaNum)
-                    FileGet(intFile, desaTrackNum)
+                    FileGet(intFile, strComment)
+                    FileGet(intFile, bytZero)
+                    FileGet(intFile, bytTrack)
                     'Strip any extra Null values off the end
                     TagTitle = LeftToNull(strTitle)
                     TagArtist = LeftToNull(strArtist)
                     TagAlbum = LeftToNull(strAlbum)
                     ' The year is not cut at a null, so a year padded with nulls keeps them.
                     TagYear = strYear
-                    TagTrack = desaTrackNum
-                    TagComment = LeftToNull(strNum)
+                    TagTrack = bytTrack
+                    TagComment = LeftToNull(strComment)
                 End If
             End If
             FileClose(intFile)
-        Catch ex
+        Catch ex As Exception
             ' Failures are reported only through TagType. TagRet keeps whatever was assigned
             ' before the exception, which is Unknown by default.
             TagType = "Error: " & ex.Message & vbCrLf

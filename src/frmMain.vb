@@ -316,17 +316,17 @@ Public Class frmMain
                 iCount = 0
                 For i = 0 To lstSourceFiles.Items.Count - 1
                     If lstSourceFiles.Items(i).Checked Then
-                        ReDim Preserve arrFilenames(CInt(iCount))
-                        ReDim Preserve arrParams(CInt(iCount))
-                        arrFilenames(CInt(iCount)) = lstSourceFiles.Items(i).Text
-                        arrParams(CInt(iCount)) = GetFileParams(lstSourceFiles.Items(i).Text)
-                        If (radioTrack.Checked And chkValidTag.Checked And arrParams(CInt(iCount)) = "") Then
+                        ReDim Preserve arrFilenames(iCount)
+                        ReDim Preserve arrParams(iCount)
+                        arrFilenames(iCount) = lstSourceFiles.Items(i).Text
+                        arrParams(iCount) = GetFileParams(lstSourceFiles.Items(i).Text)
+                        If (radioTrack.Checked And chkValidTag.Checked And arrParams(iCount) = "") Then
                             'Skip this file if track-sorting and only valid files (with track no in tag)
                             iCount -= 1
-                            ReDim Preserve arrFilenames(CInt(iCount))
-                            ReDim Preserve arrParams(CInt(iCount))
+                            ReDim Preserve arrFilenames(iCount)
+                            ReDim Preserve arrParams(iCount)
                         Else
-                            If FileHasNumber(arrFilenames(CInt(iCount))) Then bHasNumber = True
+                            If FileHasNumber(arrFilenames(iCount)) Then bHasNumber = True
                         End If
                         iCount += 1
                     End If
@@ -474,9 +474,9 @@ Public Class frmMain
         If radioTrack.Checked Then
             If IsMusicFile(FullPath) Then
                 musictag = New clsMusicTag
-                ' The key stays empty when the file is not a music file or ReadTag returns 0 or
-                ' less. With chkValidTag checked, PopulateDestList drops such files.
-                If musictag.ReadTag(FullPath) > 0 Then tmpString = musictag.TagTrack.ToString
+                ' The key stays empty when the file is not a music file or ReadTag finds no tag
+                ' (Unknown). With chkValidTag checked, PopulateDestList drops such files.
+                If musictag.ReadTag(FullPath) > clsMusicTag.TagTypes.Unknown Then tmpString = musictag.TagTrack.ToString
                 musictag = Nothing
             End If
         ElseIf radioPlaylist.Checked Then
@@ -501,8 +501,8 @@ Public Class frmMain
                 FileName = txtSourceFolder.Text & "\" & lstSourceFiles.Items(lstSourceFiles.SelectedIndices(0)).Text
                 lblFileInfo.Text = ""
                 If IsMusicFile(FileName) Then
-                    ' When ReadTag returns 0 or less, only TagType is shown for the music file.
-                    If musictag.ReadTag(FileName) > 0 Then
+                    ' When ReadTag finds no tag (Unknown), only TagType is shown for the music file.
+                    If musictag.ReadTag(FileName) > clsMusicTag.TagTypes.Unknown Then
                         lblFileInfo.Text = "Artist: " & musictag.TagArtist & vbCrLf & _
                                            "Track title: " & musictag.TagTitle & vbCrLf & _
                                            "Album: " & musictag.TagAlbum & vbCrLf & _
@@ -618,8 +618,8 @@ Public Class frmMain
                                 ' Matching ignores case and stops at the first matching file.
                                 ' RecNo grows only on a match, so matched files get the positions
                                 ' 0, 1, 2, ... in playlist order.
-                                If Playlist.ToUpper = arrFilenames(CInt(RecPos)).ToUpper Then
-                                    arrParams(CInt(RecPos)) = CStr(RecNo)
+                                If Playlist.ToUpper = arrFilenames(RecPos).ToUpper Then
+                                    arrParams(RecPos) = CStr(RecNo)
                                     RecNo += 1
                                     Exit For
                                 End If
@@ -674,9 +674,9 @@ Public Class frmMain
                 If chkDestSame.Checked Then
                     ' A name that stays as it is (no index-number to remove) is left alone, as
                     ' Rename refuses a new name that exists.
-                    If arrFilenames(CInt(i)) <> lstDestFiles.Items(CInt(i)) Then Rename(txtSourceFolder.Text & arrFilenames(CInt(i)), txtSourceFolder.Text & lstDestFiles.Items(CInt(i)))
+                    If arrFilenames(i) <> lstDestFiles.Items(i) Then Rename(txtSourceFolder.Text & arrFilenames(i), txtSourceFolder.Text & lstDestFiles.Items(i))
                 Else
-                    FileCopy(txtSourceFolder.Text & arrFilenames(CInt(i)), txtDestFolder.Text & lstDestFiles.Items(CInt(i)))
+                    FileCopy(txtSourceFolder.Text & arrFilenames(i), txtDestFolder.Text & lstDestFiles.Items(i))
                 End If
                 'Show progress
                 lblDestNumFiles.Text = "Files done: " & (i + 1)
